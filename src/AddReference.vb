@@ -1,7 +1,7 @@
 ''' <summary>
 ''' Dialog for editing the build's referenced component files. Each row holds the file name in
-''' column 0 and its folder in column 1, and callers rebuild the full path as folder &amp; "\" &amp;
-''' name.
+''' column 0 and its folder in column 1, and callers rebuild the full path as folder &amp;
+''' System.IO.Path.DirectorySeparatorChar &amp; name.
 ''' </summary>
 Public Class AddReference
 
@@ -62,7 +62,7 @@ Public Class AddReference
             For i As Integer = 0 To ListViewComponents.Items.Count - 1
                 ' Duplicates are found by comparing the rebuilt path with the chosen file name as
                 ' whole strings.
-                If ListViewComponents.Items(i).SubItems(1).Text + "\" + ListViewComponents.Items(i).SubItems(0).Text = OpenFileDialog1.FileName Then
+                If ListViewComponents.Items(i).SubItems(1).Text + System.IO.Path.DirectorySeparatorChar + ListViewComponents.Items(i).SubItems(0).Text = OpenFileDialog1.FileName Then
                     MsgBox("Component """ + OpenFileDialog1.FileName + """ already exists.", MsgBoxStyle.Information, My.Application.Info.Title)
                     Exit Sub
                 End If
@@ -101,10 +101,10 @@ Public Class AddReference
             On Error Resume Next
             ' Walks backwards so that removing a row does not shift the rows still to be visited.
             For i As Integer = ListViewComponents.Items.Count - 1 To 0 Step -1
-                If FileExistence(ListViewComponents.Items(i).SubItems(1).Text & "\" & ListViewComponents.Items(i).SubItems(0).Text) = False Then
+                If FileExistence(ListViewComponents.Items(i).SubItems(1).Text & System.IO.Path.DirectorySeparatorChar & ListViewComponents.Items(i).SubItems(0).Text) = False Then
                     If FormMain.Parameters.ReferencedAssemblies.Count Then
                         For j As Integer = FormMain.Parameters.ReferencedAssemblies.Count - 1 To 0 Step -1
-                            If FormMain.Parameters.ReferencedAssemblies(j).ToString = ListViewComponents.Items(i).SubItems(1).Text + "\" + ListViewComponents.Items(i).SubItems(0).Text Then
+                            If FormMain.Parameters.ReferencedAssemblies(j).ToString = ListViewComponents.Items(i).SubItems(1).Text + System.IO.Path.DirectorySeparatorChar + ListViewComponents.Items(i).SubItems(0).Text Then
                                 FormMain.Parameters.ReferencedAssemblies.RemoveAt(j)
                             End If
                         Next
@@ -140,7 +140,7 @@ Public Class AddReference
         If ListViewComponents.Items.Count Then
             On Error Resume Next
             For i As Integer = ListViewComponents.Items.Count - 1 To 0 Step -1
-                Ref = ListViewComponents.Items(i).SubItems(1).Text & "\" & ListViewComponents.Items(i).SubItems(0).Text
+                Ref = ListViewComponents.Items(i).SubItems(1).Text & System.IO.Path.DirectorySeparatorChar & ListViewComponents.Items(i).SubItems(0).Text
                 If FileExistence(Ref) Then
                     FormMain.Parameters.ReferencedAssemblies.Add(Ref)
                 End If
@@ -172,7 +172,7 @@ Public Class AddReference
     End Function
 
     ''' <summary>
-    ''' Scans from the second-to-last character back to the last "\". For "C:\a\b.dll" (length 10),
+    ''' Scans from the second-to-last character back to the last directory separator. For "C:\a\b.dll" (length 10),
     ''' the match is at position 5, so the result is the first 4 characters, "C:\a", with no
     ''' trailing backslash.
     ''' </summary>
@@ -180,7 +180,7 @@ Public Class AddReference
         Dim NameCount As Integer
         Dim PartName As String = ""
         For NameCount = 1 To Len(FullPath)
-            If Mid(FullPath, Len(FullPath) - NameCount, 1) = "\" Then
+            If Mid(FullPath, Len(FullPath) - NameCount, 1) = System.IO.Path.DirectorySeparatorChar Then
                 PartName = Mid(FullPath, 1, Len(FullPath) - NameCount - 1)
                 Exit For
             End If
@@ -190,13 +190,13 @@ Public Class AddReference
     End Function
 
     ''' <summary>
-    ''' Returns the text after the last "\", so "C:\a\b.dll" gives "b.dll" (start 10 - 5 + 1 = 6).
+    ''' Returns the text after the last directory separator, so "C:\a\b.dll" gives "b.dll" (start 10 - 5 + 1 = 6).
     ''' </summary>
     Public Function GetFile(ByVal FullPath As String) As String
         Dim NameCount As Integer
         Dim PartName As String = ""
         For NameCount = 1 To Len(FullPath)
-            If Mid(FullPath, Len(FullPath) - NameCount, 1) = "\" Then
+            If Mid(FullPath, Len(FullPath) - NameCount, 1) = System.IO.Path.DirectorySeparatorChar Then
                 PartName = Mid(FullPath, Len(FullPath) - NameCount + 1, Len(FullPath))
                 Exit For
             End If
