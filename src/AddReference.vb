@@ -112,12 +112,10 @@ Public Class AddReference
                     ListViewComponents.Items(i).Remove()
 
                 End If
-                ' Remove is enabled as soon as any selected row is found, and the scan stops
-                ' there.
+                ' Remove is enabled when any selected row is found; the scan goes on to every row.
                 If ListViewComponents.Items(i).Selected = True Then
                     Remove_Button.Enabled = True
                     SelChanged = True
-                    Exit For
                 End If
             Next
             If SelChanged = False Then
@@ -131,15 +129,15 @@ Public Class AddReference
     End Sub
 
     ''' <summary>
-    ''' Rebuilds the references from scratch. Rows are read last to first, so the stored order is
-    ''' the reverse of the list, and files missing at this moment are left out.
+    ''' Rebuilds the references from scratch in the list's order. Files missing at this moment are
+    ''' left out.
     ''' </summary>
     Private Sub ApplyValues()
         FormMain.Parameters.ReferencedAssemblies.Clear()
         Dim Ref As String
         If ListViewComponents.Items.Count Then
             On Error Resume Next
-            For i As Integer = ListViewComponents.Items.Count - 1 To 0 Step -1
+            For i As Integer = 0 To ListViewComponents.Items.Count - 1
                 Ref = ListViewComponents.Items(i).SubItems(1).Text & System.IO.Path.DirectorySeparatorChar & ListViewComponents.Items(i).SubItems(0).Text
                 If FileExistence(Ref) Then
                     FormMain.Parameters.ReferencedAssemblies.Add(Ref)

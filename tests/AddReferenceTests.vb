@@ -172,6 +172,17 @@ Public Class AddReferenceTests
     End Sub
 
     <Fact>
+    Public Sub WatchDropsAVanishedFileAboveASelectedRow()
+        Using Dialog As AddReference = ShowDialogOn("A.dll", "B.dll")
+            Dialog.ListViewComponents.Items(1).Selected = True
+            File.Delete(Path.Combine(Folder, "A.dll"))
+            Assert.True(WaitFor(Function() Rows(Dialog).Length = 1))
+            Assert.Equal({"B.dll | " & Folder}, Rows(Dialog))
+            Assert.Equal({Path.Combine(Folder, "B.dll")}, References.Cast(Of String))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub OkStoresTheRowsWhoseFilesExistAndOpeningAgainListsThem()
         References.AddRange(MakeFiles("A.dll", "B.dll", "C.dll"))
         OpenFromMain(Sub(Dialog)
@@ -188,6 +199,14 @@ Public Class AddReferenceTests
                          Dialog.Cancel_Button.PerformClick()
                      End Sub)
         Assert.Equal({"A.dll | " & Folder}, Listed)
+    End Sub
+
+    <Fact>
+    Public Sub OkKeepsTheListsOrder()
+        Dim Files As String() = MakeFiles("A.dll", "B.dll")
+        References.AddRange(Files)
+        OpenFromMain(Sub(Dialog) Dialog.OK_Button.PerformClick())
+        Assert.Equal(Files, References.Cast(Of String))
     End Sub
 
     <Fact>
