@@ -40,9 +40,7 @@ Public Class AddReferenceTests
 
     ''' <summary>Lists the references and shows a dialog whose Load lists them.</summary>
     Private Function ShowDialogOn(ByVal ParamArray Names As String()) As AddReference
-        For Each FullPath As String In MakeFiles(Names)
-            References.Add(FullPath)
-        Next
+        References.AddRange(MakeFiles(Names))
         Dim Dialog As New AddReference
         Dialog.Show()
         Return Dialog
@@ -82,6 +80,16 @@ Public Class AddReferenceTests
         Main.AddReference_Button.PerformClick()
     End Sub
 
+    ''' <summary>Opens the dialog from FormMain, returns the rows its Load lists and cancels it.</summary>
+    Private Shared Function RowsOnOpening() As String()
+        Dim Listed As String() = Nothing
+        OpenFromMain(Sub(Dialog)
+                         Listed = Rows(Dialog)
+                         Dialog.Cancel_Button.PerformClick()
+                     End Sub)
+        Return Listed
+    End Function
+
     <Fact>
     Public Sub StartShowsFormMainAsTheMainForm()
         Dim Program As Global.Compiler.My.MyApplication = Global.Compiler.My.MyProject.Application
@@ -97,12 +105,7 @@ Public Class AddReferenceTests
     <Fact>
     Public Sub OpenListsEveryReferenceByNameAndFolder()
         References.AddRange(MakeFiles("A.dll", "B.dll"))
-        Dim Listed As String() = Nothing
-        OpenFromMain(Sub(Dialog)
-                         Listed = Rows(Dialog)
-                         Dialog.Cancel_Button.PerformClick()
-                     End Sub)
-        Assert.Equal({"A.dll | " & Folder, "B.dll | " & Folder}, Listed)
+        Assert.Equal({"A.dll | " & Folder, "B.dll | " & Folder}, RowsOnOpening())
     End Sub
 
     <Fact>
@@ -192,13 +195,7 @@ Public Class AddReferenceTests
                          Dialog.OK_Button.PerformClick()
                      End Sub)
         Assert.Equal({Path.Combine(Folder, "A.dll")}, References.Cast(Of String))
-
-        Dim Listed As String() = Nothing
-        OpenFromMain(Sub(Dialog)
-                         Listed = Rows(Dialog)
-                         Dialog.Cancel_Button.PerformClick()
-                     End Sub)
-        Assert.Equal({"A.dll | " & Folder}, Listed)
+        Assert.Equal({"A.dll | " & Folder}, RowsOnOpening())
     End Sub
 
     <Fact>
