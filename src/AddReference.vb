@@ -110,7 +110,7 @@ Public Class AddReference
                         Next
                     End If
                     ListViewComponents.Items(i).Remove()
-
+                    Continue For
                 End If
                 ' Remove is enabled when any selected row is found; the scan goes on to every row.
                 If ListViewComponents.Items(i).Selected = True Then
